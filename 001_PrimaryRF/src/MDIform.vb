@@ -22,8 +22,12 @@ Public Class MDIform
     ''' Long is 64 bits in VB.NET, which matches the 64-bit value these calls write through the
     ''' ByRef argument.
     ''' </summary>
-    Public Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Public Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
+    Public Shared Function QueryPerformanceCounter(ByRef X As Long) As Short
+        X = Stopwatch.GetTimestamp : Return 1
+    End Function
+    Public Shared Function QueryPerformanceFrequency(ByRef X As Long) As Short
+        X = Stopwatch.Frequency : Return 1
+    End Function
     Private PerformFreq As Long
     Public Sub ReadBaseBand()
         Dim Wave As String

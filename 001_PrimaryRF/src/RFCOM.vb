@@ -9,8 +9,12 @@ Public Class RFCOM
     ''' <summary>
     ''' Long is 64 bits in .NET, which matches the counter's 64-bit value.
     ''' </summary>
-    Public Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Public Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
+    Public Shared Function QueryPerformanceCounter(ByRef X As Long) As Short
+        X = Stopwatch.GetTimestamp : Return 1
+    End Function
+    Public Shared Function QueryPerformanceFrequency(ByRef X As Long) As Short
+        X = Stopwatch.Frequency : Return 1
+    End Function
 
     Private SerialPort1 As New System.IO.Ports.SerialPort
 

@@ -11,10 +11,14 @@ Public Class USGCOMport
     Inherits Control
     Private PerformFreq As Long
     Public Declare Function timeGetTime Lib "winmm.dll" () As Long
-    ' found in kernel32.dll
-    Public Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    ' found in Kernel32.dll
-    Public Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
+    ' Stopwatch gives the performance counter
+    Public Shared Function QueryPerformanceCounter(ByRef X As Long) As Short
+        X = Stopwatch.GetTimestamp : Return 1
+    End Function
+    ' and its frequency
+    Public Shared Function QueryPerformanceFrequency(ByRef X As Long) As Short
+        X = Stopwatch.Frequency : Return 1
+    End Function
 
 
     Private SerialPort1 As New IO.Ports.SerialPort
