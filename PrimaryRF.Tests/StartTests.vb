@@ -4,6 +4,8 @@ Public Class StartTests
     <Fact>
     Public Sub StartOpensMainWindowWithPanelsHiddenAndDisconnectDisabled()
         Dim Seen As MDIform = Nothing
+        ' A main window left by another test goes, so that the start makes its own.
+        Primary_RF.My.MyProject.Forms.MDIform = Nothing
         Dim Check As New Timer With {.Interval = 100}
         AddHandler Check.Tick, Sub()
                                    Seen = CType(Application.OpenForms("MDIform"), MDIform)

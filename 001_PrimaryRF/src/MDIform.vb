@@ -297,6 +297,10 @@ Public Class MDIform
 
     End Sub
 
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+
     Private Sub ManuToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManuToolStripMenuItem.Click
         ' Auto and Manual act as one choice, with exactly one of them checked.
         AutoToolStripMenuItem.Checked = False
