@@ -19,12 +19,13 @@ Module UI
     ''' <summary>
     ''' Each time a visible form whose type is named TypeName is open, runs Answer on it, Times
     ''' times in all; this answers the modal dialogs or message boxes that the code under test opens.
+    ''' Where Ready is given, it waits until Ready gives True for that form too.
     ''' </summary>
-    Sub WhenShown(ByVal TypeName As String, ByVal Answer As Action(Of Form), Optional ByVal Times As Integer = 1)
+    Function WhenShown(ByVal TypeName As String, ByVal Answer As Action(Of Form), Optional ByVal Times As Integer = 1, Optional ByVal Ready As Func(Of Form, Boolean) = Nothing) As Timer
         Dim T As New Timer With {.Interval = 50}
         AddHandler T.Tick, Sub()
                                For Each F As Form In Application.OpenForms
-                                   If F.GetType().Name = TypeName AndAlso F.Visible Then
+                                   If F.GetType().Name = TypeName AndAlso F.Visible AndAlso (Ready Is Nothing OrElse Ready(F)) Then
                                        Times -= 1
                                        If Times = 0 Then T.Stop()
                                        Answer(F)
@@ -33,17 +34,30 @@ Module UI
                                Next
                            End Sub
         T.Start()
-    End Sub
+        Return T
+    End Function
 
     ''' <summary>
     ''' Closes the next Times message boxes and adds their texts to Seen.
     ''' </summary>
-    Sub AnswerMessageBoxes(ByVal Seen As List(Of String), ByVal Times As Integer)
-        WhenShown("MessageBoxForm", Sub(F)
-                                        Seen.Add(CStr(F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)))
-                                        F.Close()
-                                    End Sub, Times)
-    End Sub
+    Function AnswerMessageBoxes(ByVal Seen As List(Of String), ByVal Times As Integer) As Timer
+        Return WhenShown("MessageBoxForm", Sub(F)
+                                               Seen.Add(CStr(Field(F, "msgbox_text")))
+                                               F.Close()
+                                           End Sub, Times)
+    End Function
+
+    ''' <summary>
+    ''' The value of a field that Obj's class or one of its bases keeps to itself.
+    ''' </summary>
+    Function Field(ByVal Obj As Object, ByVal Name As String) As Object
+        Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim T As Type = Obj.GetType()
+        Do While T.GetField(Name, Flags) Is Nothing
+            T = T.BaseType
+        Loop
+        Return T.GetField(Name, Flags).GetValue(Obj)
+    End Function
 
     ''' <summary>
     ''' The program's main window, its default instance, shown.
@@ -60,8 +74,8 @@ Module UI
     Function Connected() As MDIform
         Dim F As MDIform = Main()
         F.AutoToolStripMenuItem.PerformClick()
-        If Not F.GRFisOK Then F.grfButton.PerformClick()
-        If Not F.GSPisOK Then F.gspButton.PerformClick()
+        F.grfButton.PerformClick()
+        F.gspButton.PerformClick()
         Return F
     End Function
 

@@ -84,7 +84,7 @@ Public Class RFCOM
         ' InStr gives 0 when IDName does not appear in the reply.
         If InStr(Nationdata, IDName, CompareMethod.Text) <> 0 Then
             ' IDName is replaced by the full reply. After a successful connect, GetIDN no longer
-            ' matches "GWINSTEK-" and sends *IDN?.
+            ' matches "PELNETRA-" and sends *IDN?.
             IDName = Nationdata
             Return True
         Else
@@ -404,7 +404,7 @@ Public Class RFCOM
         Dim stResponse As String = ""
         Dim stCMD As String = ""
 
-        If IDName = "GWINSTEK-" Then
+        If IDName = "PELNETRA-" Then
             stCMD = USGName
         Else
             stCMD = "*IDN?"
