@@ -17,8 +17,7 @@ for t in /dev/ttyS*; do [ -e "$t" ] && mount --bind /dev/null "$t"; done
 work=$(mktemp -d)
 pids=()
 cleanup() {
-  kill "${pids[@]}" 2>/dev/null || true
-  wait 2>/dev/null || true
+  for ((i = ${#pids[@]} - 1; i >= 0; i--)); do kill "${pids[i]}" 2>/dev/null || true; wait "${pids[i]}" 2>/dev/null || true; done
   rm -f /dev/ttyUSB0 /dev/ttyUSB1 /dev/ttyUSB2
   rm -rf "$work"
 }

@@ -31,7 +31,7 @@ Public Class GGTLib
         End If
         ' Truncates to 0.01 MHz before choosing the divider, e.g. 1234.567 becomes 1234.56. R1 and
         ' R0 truncate the same way, so all three words agree.
-        currentfreq = Fix(currentfreq * 100) / 100
+        currentfreq = Fix(CDec(currentfreq) * 100) / 100
         ' These thresholds must stay identical to those in ADF4351_R0. Each band keeps frequency
         ' times divider between 2200 and 4400.
         If currentfreq >= 2200 Then
@@ -79,7 +79,7 @@ Public Class GGTLib
         If currentfreq < 34.5 Or currentfreq > 4400 Then
             Return ("-1" & Chr(13))
         End If
-        currentfreq = Fix(currentfreq * 100) / 100
+        currentfreq = Fix(CDec(currentfreq) * 100) / 100
         ' The mode chosen here must match the Channel_Spacing that ADF4351_R0 chooses with the
         ' same test.
         If currentfreq = Int(currentfreq) Then
@@ -115,7 +115,7 @@ Public Class GGTLib
             'if user set the freq less than 34.5MHz or larger than 4400MHz then return -1
             Return ("-1" & Chr(13))
         End If
-        currentfreq = Fix(currentfreq * 100) / 100
+        currentfreq = Fix(CDec(currentfreq) * 100) / 100
         If (currentfreq >= 2200) Then
             BandDivider = 1
         ElseIf (currentfreq >= 1100 And currentfreq < 2200) Then
