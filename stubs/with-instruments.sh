@@ -27,9 +27,9 @@ trap cleanup EXIT
 sed 's#</configuration>#<dllmap dll="MonoPosixHelper"><dllentry dll="libc.so.6" name="set_signal" target="isatty"/></dllmap>\n<dllmap dll="MonoPosixHelper" target="$mono_libdir/libMonoPosixHelper.so" os="!windows" />\n</configuration>#' \
   /etc/mono/config > "$work/mono-config"
 export MONO_CONFIG="$work/mono-config" MONO_IOMAP=all
-if ! pgrep -x cupsd >/dev/null && [ -x /usr/sbin/cupsd ]; then
+if [ -x /usr/sbin/cupsd ] && [ "$(lpstat -r 2>/dev/null)" != "scheduler is running" ]; then
   /usr/sbin/cupsd
-  for i in $(seq 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.1; done
+  for i in $(seq 50); do [ "$(lpstat -r 2>/dev/null)" = "scheduler is running" ] && break; sleep 0.1; done
 fi
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -E 2>/dev/null || true
 lpadmin -d PDF 2>/dev/null || true
