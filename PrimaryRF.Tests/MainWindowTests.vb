@@ -1,5 +1,3 @@
-Imports Primary_RF
-
 ''' <summary>
 ''' The jobs of the main window against the instrument stand-ins.
 ''' </summary>

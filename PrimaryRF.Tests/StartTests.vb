@@ -1,5 +1,3 @@
-Imports Primary_RF
-
 Public Class StartTests
     <Fact>
     Public Sub StartOpensMainWindowWithPanelsHiddenAndDisconnectDisabled()

@@ -1,5 +1,3 @@
-Imports Primary_RF
-
 ''' <summary>
 ''' Helpers that drive the program's forms from a test, on the test's own thread.
 ''' </summary>

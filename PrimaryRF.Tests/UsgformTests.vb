@@ -1,5 +1,3 @@
-Imports Primary_RF
-
 ''' <summary>
 ''' The jobs of the USG window (Action menu) against the stand-ins, where the GSP-730 measures the
 ''' USG's output. Every sweep has 50 points from 100 to 500 MHz.
