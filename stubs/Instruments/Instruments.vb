@@ -161,13 +161,12 @@ Module Instruments
     ''' signals' own frequencies.
     ''' </summary>
     Function PeakMHz() As Double
-        Dim Best As Double = StartMHz
-        For i As Integer = 0 To 502
-            Dim F As Double = StartMHz + (StopMHz - StartMHz) * i / 500
-            If i = 501 Then F = RFMHz
-            If i = 502 Then F = If(HasR0, USGMHz(), StartMHz)
-            If F >= StartMHz And F <= StopMHz And Level(F) > Level(Best) Then Best = F
+        Dim Candidates As New List(Of Double)
+        For i As Integer = 0 To 500
+            Candidates.Add(StartMHz + (StopMHz - StartMHz) * i / 500)
         Next
-        Return Best
+        Candidates.Add(RFMHz)
+        If HasR0 Then Candidates.Add(USGMHz())
+        Return Candidates.Where(Function(F) F >= StartMHz And F <= StopMHz).OrderByDescending(AddressOf Level).First()
     End Function
 End Module
