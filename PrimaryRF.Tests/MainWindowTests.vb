@@ -163,13 +163,6 @@ Public Class MainWindowTests
         Assert.True(TopTracePixel(Plot, 40 + 160) < TopTracePixel(Plot, 41) - 30)
     End Sub
 
-    Private Function TopTracePixel(ByVal Plot As Bitmap, ByVal X As Integer) As Integer
-        For Y As Integer = 0 To Plot.Height - 1
-            If Plot.GetPixel(X, Y).ToArgb() = Color.GreenYellow.ToArgb() Then Return Y
-        Next
-        Return Plot.Height
-    End Function
-
     <Fact>
     Public Sub DisconnectHidesThePanelAndTheButtonConnectsAgain()
         Dim F As MDIform = Connected()

@@ -58,6 +58,16 @@ Module UI
     End Function
 
     ''' <summary>
+    ''' The highest row of column X in a plot that holds a trace pixel, or the plot's height.
+    ''' </summary>
+    Function TopTracePixel(ByVal Plot As Bitmap, ByVal X As Integer) As Integer
+        For Y As Integer = 0 To Plot.Height - 1
+            If Plot.GetPixel(X, Y).ToArgb() = Color.GreenYellow.ToArgb() Then Return Y
+        Next
+        Return Plot.Height
+    End Function
+
+    ''' <summary>
     ''' The program's main window, its default instance, shown.
     ''' </summary>
     Function Main() As MDIform

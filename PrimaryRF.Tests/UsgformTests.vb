@@ -79,6 +79,8 @@ Public Class UsgformTests
     <Fact>
     Public Sub SingleSweepTracesTheUSGsLevelLessTheCableLoss()
         WithUsgform(Sub(U)
+                        U.refNum.Value = 0
+                        U.ComboBox1.SelectedIndex = 2
                         Sweep(U)
                         Dim L() As Single = Levels(U)
                         Dim Freqs() As Double = CType(Field(U, "usgbuff"), Double())
@@ -88,6 +90,10 @@ Public Class UsgformTests
                             Assert.InRange(L(i), -10.0F, 0.0F)
                         Next
                         Assert.True(L(50) < L(0) - 1)
+                        ' At 2 dB a 30-pixel division, with 0 dBm on the top line (row 30), a level L
+                        ' lies 15 * -L rows lower; column 44 is halfway between points 0 and 1.
+                        Dim Row As Double = 30 - 15 * (L(0) + L(1)) / 2
+                        Assert.InRange(CDbl(TopTracePixel(CType(Field(U, "MP"), MyCanvas).Mybmp, 44)), Row - 2, Row + 2)
                         Assert.True(U.Button2.Enabled)
                     End Sub)
     End Sub

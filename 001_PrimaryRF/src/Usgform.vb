@@ -83,14 +83,14 @@ Public Class Usgform
         MYpen.DashStyle = Drawing2D.DashStyle.Solid
         If ReadCount >= 1 Then
             For v = 0 To ReadCount - 1
-                ' 80 dB spans the 240-pixel height, 3 px per dB. A level equal to Reflevel sits on
-                ' the top line and Reflevel - 80 sits on the bottom line. With Reflevel -10 and a
-                ' peak of -50 dBm, y = 240 * 40 / 80 = 120, mid-screen. Values outside the frame
+                ' A level equal to Reflevel sits on the top line and each 30-pixel division is the
+                ' chosen scale, as the labels say. With Reflevel -10, scale 10 and a peak of
+                ' -50 dBm, y = 240 + 30 * -40 / 10 = 120, mid-screen. Values outside the frame
                 ' are clamped to it.
-                y1 = 240 * (80 - Reflevel + PeakBuff(v)) / 80
+                y1 = 240 + 30 * (PeakBuff(v) - Reflevel) / Val(ComboBox1.Text)
                 If y1 > 240 Then y1 = 240
                 If y1 < 0 Then y1 = 0
-                y2 = 240 * (80 - Reflevel + PeakBuff(v + 1)) / 80
+                y2 = 240 + 30 * (PeakBuff(v + 1) - Reflevel) / Val(ComboBox1.Text)
                 If y2 > 240 Then y2 = 240
                 If y2 < 0 Then y2 = 0
                 ' Point n lands at n * 400 / SingSweepOK pixels: 400 points give 1 px each, 50
@@ -99,7 +99,7 @@ Public Class Usgform
                 x2 = (v + 1) * (400 / SingSweepOK)
                 MP.MyGraphic.DrawLine(MYpen, x1, y1, x2, y2)
             Next
-            y1 = 240 * (80 - Reflevel + PeakBuff(MarkCount)) / 80
+            y1 = 240 + 30 * (PeakBuff(MarkCount) - Reflevel) / Val(ComboBox1.Text)
             If y1 > 240 Then y1 = 240
             If y1 < 0 Then y1 = 0
             MYpen.Color = PenColor
