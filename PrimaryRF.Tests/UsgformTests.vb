@@ -74,6 +74,10 @@ Public Class UsgformTests
                                        End Sub)
         Assert.True(F.USGAsTGForGSP730ToolStripMenuItem.Enabled)
         Assert.True(F.Timer2.Enabled)
+        ' The USG search went through RF; a GRF-1300 setting made afterwards still reaches it.
+        Dim Freq As Decimal = F.rfNum.Value + 1
+        F.rfNum.Value = Freq
+        Assert.Equal(CStr(Freq), Ask(RF, "RF?"))
     End Sub
 
     <Fact>

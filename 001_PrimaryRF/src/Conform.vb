@@ -21,6 +21,7 @@ Public Class Conform
         RF.PortName = ComboBox1.Text
         ' On failure the dialog stays open so another port can be tried.
         If RF.connect Then
+            GRFCOM = RF.PortName
             MDIform.GRFConnectOK()
             Me.Close()
         Else

@@ -491,6 +491,8 @@ Public Class MDIform
             Else
                 ToolStripStatusLabel1.Text = "Connected Error!"
             End If
+            ' The search above used RF, so RF is pointed back at the GRF-1300's port.
+            If GRFisOK Then RF.PortName = GRFCOM : RF.OpenCOM()
             ToolStripStatusLabel1.Text = "It's connecting to GSP-730!"
             IDName = "GSP"
             If AutoConnect("GSP") = True Then
