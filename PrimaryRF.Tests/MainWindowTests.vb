@@ -74,6 +74,18 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AQueryThatGetsNoAnswerLeavesThePortClosedForTheNext()
+        Dim Port As New RFCOM With {.PortName = "/dev/ttyUSB1"}
+        Dim Reply As String = ""
+        Assert.True(Port.OpenCOM())
+        Assert.Throws(Of TimeoutException)(Function() Port.SendQuery("meas:mark:topeak 1", Reply))
+        Assert.Contains("GSP", Ask(Port, "*IDN?"))
+        ' The trace query reads 501 lines; *IDN? gives one.
+        Assert.Throws(Of TimeoutException)(Function() Port.Send_Query("*IDN?", Reply))
+        Assert.Contains("GSP", Ask(Port, "*IDN?"))
+    End Sub
+
+    <Fact>
     Public Sub GRFSettingsChangeTheGenerator()
         Dim F As MDIform = Connected()
         F.afNum.Value = 2.5D

@@ -269,7 +269,7 @@ Public Class RFCOM
     ''' With ReadCount above 0, one Read returns whatever is available, up to ReadCount bytes, so
     ''' fewer may come back. byters holds 51 bytes, so ReadCount must not exceed 51. Otherwise
     ''' ReadLine waits for the port's NewLine. Errors are appended to ErrMessage and rethrown,
-    ''' leaving inString unchanged.
+    ''' leaving inString unchanged and the port closed.
     ''' </summary>
     Public Function SendQuery(ByVal Command As String, _
                 ByRef inString As String, _
@@ -329,6 +329,7 @@ Public Class RFCOM
         Catch ex As Exception
             ErrMessage.Message = ErrMessage.Message & ex.Message
             BolRes = False
+            If SerialPort1.IsOpen Then SerialPort1.Close()
             Throw ex
 
         End Try
@@ -385,6 +386,8 @@ Public Class RFCOM
             ErrMessage.Message = ErrMessage.Message & ex.Message
 
             BolRes = False
+
+            If SerialPort1.IsOpen Then SerialPort1.Close()
 
             Throw ex
 
