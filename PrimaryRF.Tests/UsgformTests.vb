@@ -126,6 +126,30 @@ Public Class UsgformTests
     End Sub
 
     <Fact>
+    Public Sub ASweepThatLosesTheAnalyzerStopsAndSaysSo()
+        WithUsgform(Sub(U)
+                        Dim Ticks As Integer = 0
+                        Dim T As New Timer With {.Interval = 20}
+                        AddHandler T.Tick, Sub()
+                                               If Ticks = 0 And CInt(Field(U, "ReadCount")) >= 2 Then IO.File.Move("/dev/ttyUSB1", "/dev/ttyUSB1.gone")
+                                               If Ticks > 0 Or IO.File.Exists("/dev/ttyUSB1.gone") Then Ticks += 1
+                                               ' A sweep that goes on without the analyzer is stopped after 10 s.
+                                               If Ticks = 500 Then U.Button4.PerformClick()
+                                           End Sub
+                        Sweep(U, 1)
+                        T.Start()
+                        Try
+                            U.Button5.PerformClick()
+                        Finally
+                            T.Stop()
+                            If IO.File.Exists("/dev/ttyUSB1.gone") Then IO.File.Move("/dev/ttyUSB1.gone", "/dev/ttyUSB1")
+                        End Try
+                        Assert.Contains("Connected Error!", Boxes)
+                        Assert.True(Ticks < 500)
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PowerLevelLowersTheNextSweep()
         WithUsgform(Sub(U)
                         Sweep(U, 3)
@@ -158,6 +182,7 @@ Public Class UsgformTests
                         Sweep(U, 3)
                         U.USGFreqNum.Value = 0
                         Assert.All(Levels(U).Take(3), Sub(L) Assert.Equal(-13.0F, L, 1))
+                        U.offRB.Checked = True
                     End Sub)
     End Sub
 
@@ -203,6 +228,9 @@ Public Class UsgformTests
                         Assert.Contains("Please Sweep again!", Boxes)
                         U.ComboBox2.SelectedIndex = 3
                         Assert.True(U.Button2.Enabled)
+                        ' A sweep stopped midway mixes new levels with old ones.
+                        Sweep(U, 3)
+                        Assert.False(U.Button2.Enabled)
                     End Sub)
     End Sub
 
@@ -211,6 +239,8 @@ Public Class UsgformTests
         Dim Path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".csv")
         WithUsgform(Sub(U)
                         Sweep(U, 3)
+                        ' A point count chosen after the sweep is for the next one.
+                        U.ComboBox2.SelectedIndex = 2
                         WhenShown("DialogForm", Sub(D)
                                                     Dim Dialog As Object = Field(D, "owner")
                                                     CType(Field(Dialog, "fileNameComboBox"), ComboBox).Text = Path
@@ -246,6 +276,10 @@ Public Class UsgformTests
                         U.stopNum.Value = 50
                         Assert.Equal(100D, U.stopNum.Value)
                         Assert.Equal("100000", Ask(GSP, "meas:freq:stp?"))
+                        ' With Start equal to Stop the marker stays on the first point.
+                        U.NumericUpDown2.Value = 300
+                        Assert.Equal(100D, U.NumericUpDown2.Value)
+                        Assert.Equal(0, CInt(Field(U, "MarkCount")))
                         U.stopNum.Value = 500
                         Dim Last As Integer = CInt(Field(U, "SingSweepOK"))
                         Click(U, 10)

@@ -55,6 +55,7 @@ Public Class Usgform
         MP = New MyCanvas(DWidth, DHeight, BackColors)
         MP.MyGraphic.Clear(BackColors)
         MYpen.Color = PenColor
+        mBrush.Color = PenColor
         MYpen.DashStyle = Drawing2D.DashStyle.Solid
         MP.MyGraphic.DrawString("Ref:" & GSPPara.ReflStr, mFont, mBrush, 40, 15)
         For v = 20 To 260 Step 30
@@ -139,6 +140,8 @@ Public Class Usgform
             USG.SendCMD(ADF4351.ADF4351_R0(c(0)))
             GSP.delay(1000)
             ReadCount = 0
+            readOK = False
+            Button2.Enabled = False
             For n = 0 To SingSweepOK
 
 
@@ -175,7 +178,8 @@ ShowWave:
             My.Application.DoEvents()
             DrawRect(PictureBox1.CreateGraphics)
         Catch ex As Exception
-
+            StopRead = True
+            MsgBox("Connected Error!")
         End Try
 
     End Sub
@@ -195,6 +199,8 @@ ShowWave:
 
 
             ReadCount = 0
+            readOK = False
+            Button2.Enabled = False
             For n = 0 To SingSweepOK
 
 
@@ -224,7 +230,8 @@ ShowWave:
             My.Application.DoEvents()
             DrawRect(PictureBox1.CreateGraphics)
         Catch ex As Exception
-
+            StopRead = True
+            MsgBox("Connected Error!")
         End Try
 
     End Sub
@@ -399,7 +406,8 @@ ShowWave:
         Timer1.Enabled = True
         Timer1.Interval = 1000
         Timer1.Start()
-        ' Repeats full sweeps until Button4 sets StopRead, which is checked at every point.
+        ' Repeats full sweeps until Button4, or an error in a sweep, sets StopRead, which is checked
+        ' at every point.
         Do
             If offRB.Checked = True Then
                 ReadPeak(usgbuff)
@@ -600,7 +608,7 @@ ShowWave:
         If NumericUpDown2.Value > stopNum.Value Then NumericUpDown2.Value = stopNum.Value
         ' Maps the marker frequency to the point at or below it. With start 100, stop 500, mark
         ' 300 and 400 points, the index is 200.
-        MarkCount = Fix((NumericUpDown2.Value - startNum.Value) / (stopNum.Value - startNum.Value) * SingSweepOK)
+        If stopNum.Value > startNum.Value Then MarkCount = Fix((NumericUpDown2.Value - startNum.Value) / (stopNum.Value - startNum.Value) * SingSweepOK) Else MarkCount = 0
         DrawRect(PictureBox1.CreateGraphics)
     End Sub
 
@@ -662,10 +670,10 @@ ShowWave:
 
                 Dirpath = My.Computer.FileSystem.GetParentPath(SaveDialog.FileName)
                 writer = New System.IO.StreamWriter(SaveDialog.FileName, False)
-                For I = 0 To WavePoint
+                For I = 0 To SingSweepOK
                     ' Frequency is written in Hz. The level comes from PeakBuff, so normalized
-                    ' values are saved when normalization is on. The row count is the current
-                    ' WavePoint + 1.
+                    ' values are saved when normalization is on. The row count is the last
+                    ' sweep's SingSweepOK + 1.
                     writer.WriteLine(usgbuff(I) * 1000000 & "," & PeakBuff(I))
                 Next
                 writer.Close() '關閉
