@@ -478,7 +478,7 @@ Public Class MDIform
     Private Sub USGAsTGForGSP730ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles USGAsTGForGSP730ToolStripMenuItem.Click
         Try
             ' The link check is stopped while ports are searched. After a successful search it
-            ' stays off.
+            ' stays off until the USG window closes; a failed one turns it back on.
             Timer2.Enabled = False
             USGAsTGForGSP730ToolStripMenuItem.Enabled = False
             ToolStripStatusLabel1.Text = "It's connecting to USG!"
@@ -510,9 +510,11 @@ Public Class MDIform
             ElseIf USGCOM = "" Then
                 MsgBox("USG Connected Error!")
                 USGAsTGForGSP730ToolStripMenuItem.Enabled = True
+                Timer2.Enabled = True
             ElseIf GSPCOM = "" Then
                 MsgBox("GSP Connected Error!")
                 USGAsTGForGSP730ToolStripMenuItem.Enabled = True
+                Timer2.Enabled = True
             End If
         Catch ex As Exception
         End Try
