@@ -154,10 +154,10 @@ Public Class UsgformTests
         WithUsgform(Sub(U)
                         Sweep(U, 3)
                         Dim Before() As Single = Levels(U)
-                        U.USGFreqNum.Value = -10
+                        U.USGPowerNum.Value = -10
                         Sweep(U, 3)
                         Dim After() As Single = Levels(U)
-                        U.USGFreqNum.Value = 0
+                        U.USGPowerNum.Value = 0
                         For i As Integer = 0 To 2
                             Assert.Equal(Before(i) - 10, After(i), 1)
                         Next
@@ -178,9 +178,9 @@ Public Class UsgformTests
                         Assert.Equal(" dBm", CStr(Field(U, "NorDB")))
                         Assert.Equal(Measured.Take(51), Levels(U).Take(51))
                         U.onRB.Checked = True
-                        U.USGFreqNum.Value = -3
+                        U.USGPowerNum.Value = -3
                         Sweep(U, 3)
-                        U.USGFreqNum.Value = 0
+                        U.USGPowerNum.Value = 0
                         Assert.All(Levels(U).Take(3), Sub(L) Assert.Equal(-13.0F, L, 1))
                         U.offRB.Checked = True
                     End Sub)
@@ -281,7 +281,7 @@ Public Class UsgformTests
                         Assert.Equal(100D, U.NumericUpDown2.Value)
                         Assert.Equal(0, CInt(Field(U, "MarkCount")))
                         U.stopNum.Value = 500
-                        Dim Last As Integer = CInt(Field(U, "SingSweepOK"))
+                        Dim Last As Integer = CInt(Field(U, "SweepPoint"))
                         Click(U, 10)
                         Assert.Equal(0, CInt(Field(U, "MarkCount")))
                         Click(U, 470)

@@ -3,7 +3,7 @@
 ''' </summary>
 Public Class GSPConform
 
-    Private Sub Conform_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GSPConform_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Owner = MDIform
         ' Lists the ports Windows reports. The list can be empty, and a name can still be typed

@@ -4,7 +4,7 @@ Imports System.Threading
 Imports System.IO.Ports
 ''' <summary>
 ''' This is the main window. It has one panel per instrument, shown after that instrument connects,
-''' and a one-second link check in Timer1_Tick.
+''' and a one-second link check in Timer2_Tick.
 ''' </summary>
 Public Class MDIform
     Private ADF4351 As New GGTLib.GGTLib
@@ -326,7 +326,7 @@ Public Class MDIform
     ''' last found port and then sends. On failure it only shows a message, and the control keeps
     ''' the unsent value.
     ''' </summary>
-    Private Sub NumericUpDown4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles centerNum.ValueChanged
+    Private Sub centerNum_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles centerNum.ValueChanged
         If IsSend = False Then Exit Sub
         If GSPisOK Then
             SendCenter()
@@ -756,7 +756,7 @@ Public Class MDIform
 
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
+    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         ' The timer is off during the check so that a MsgBox left open cannot let another tick
         ' re-enter. It is turned back on at the end.
         Timer2.Enabled = False

@@ -46,7 +46,7 @@ Public Class RFCOM
         Dim strResult As String = ""
         Dim FunStatus As Integer = 0
         Dim BolConnectFlag As Boolean = False
-        Dim Nationdata As String = ""
+        Dim IDResponse As String = ""
         Try
             Try
                 With SerialPort1
@@ -70,7 +70,7 @@ Public Class RFCOM
             End Try
             ' SendQuery rethrows its errors, so a silent or absent instrument lands in the outer
             ' Catch.
-            Nationdata = GetIDN()
+            IDResponse = GetIDN()
         Catch e As Exception 'time over!
             If SerialPort1.IsOpen Then
                 bnisOpen = False
@@ -82,10 +82,10 @@ Public Class RFCOM
 
 
         ' InStr gives 0 when IDName does not appear in the reply.
-        If InStr(Nationdata, IDName, CompareMethod.Text) <> 0 Then
+        If InStr(IDResponse, IDName, CompareMethod.Text) <> 0 Then
             ' IDName is replaced by the full reply. After a successful connect, GetIDN no longer
             ' matches "PELNETRA-" and sends *IDN?.
-            IDName = Nationdata
+            IDName = IDResponse
             Return True
         Else
             If bnisOpen Then

@@ -34,7 +34,7 @@ Partial Class Usgform
         Me.refNum = New System.Windows.Forms.NumericUpDown()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.USGFreqNum = New System.Windows.Forms.NumericUpDown()
+        Me.USGPowerNum = New System.Windows.Forms.NumericUpDown()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
@@ -67,7 +67,7 @@ Partial Class Usgform
         CType(Me.startNum, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.stopNum, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.refNum, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.USGFreqNum, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.USGPowerNum, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
@@ -171,14 +171,14 @@ Partial Class Usgform
         Me.Label2.TabIndex = 21
         Me.Label2.Text = "Power Level :"
         '
-        'USGFreqNum
+        'USGPowerNum
         '
-        Me.USGFreqNum.Location = New System.Drawing.Point(92, 18)
-        Me.USGFreqNum.Maximum = New Decimal(New Integer() {0, 0, 0, 0})
-        Me.USGFreqNum.Minimum = New Decimal(New Integer() {30, 0, 0, -2147483648})
-        Me.USGFreqNum.Name = "USGFreqNum"
-        Me.USGFreqNum.Size = New System.Drawing.Size(79, 21)
-        Me.USGFreqNum.TabIndex = 20
+        Me.USGPowerNum.Location = New System.Drawing.Point(92, 18)
+        Me.USGPowerNum.Maximum = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.USGPowerNum.Minimum = New Decimal(New Integer() {30, 0, 0, -2147483648})
+        Me.USGPowerNum.Name = "USGPowerNum"
+        Me.USGPowerNum.Size = New System.Drawing.Size(79, 21)
+        Me.USGPowerNum.TabIndex = 20
         '
         'Label3
         '
@@ -238,7 +238,7 @@ Partial Class Usgform
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.USGFreqNum)
+        Me.GroupBox2.Controls.Add(Me.USGPowerNum)
         Me.GroupBox2.Controls.Add(Me.Label2)
         Me.GroupBox2.Controls.Add(Me.Label1)
         Me.GroupBox2.Location = New System.Drawing.Point(491, 154)
@@ -484,7 +484,7 @@ Partial Class Usgform
         CType(Me.startNum, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.stopNum, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.refNum, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.USGFreqNum, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.USGPowerNum, System.ComponentModel.ISupportInitialize).EndInit()
         Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox1.PerformLayout()
         Me.GroupBox2.ResumeLayout(False)
@@ -512,7 +512,7 @@ Partial Class Usgform
     Friend WithEvents refNum As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents USGFreqNum As System.Windows.Forms.NumericUpDown
+    Friend WithEvents USGPowerNum As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox

@@ -29,7 +29,7 @@ Public Class Usgform
     Dim DHeight As Single
     Dim MarkCount As Integer = 0
     Dim WavePoint As Integer = 400
-    Dim SingSweepOK As Integer = 400
+    Dim SweepPoint As Integer = 400
     Dim readOK As Boolean = False
 
 
@@ -65,7 +65,7 @@ Public Class Usgform
         Next
         MP.MyGraphic.DrawString("Mark1: " & CStr(usgbuff(MarkCount)) & " MHz  " & PeakBuff(MarkCount) & NorDB, mFont, mBrush, 250, 15)
         MP.MyGraphic.DrawString("Start: " & CStr(usgbuff(0)) & " MHz  ", mFont, mBrush, 50, 275)
-        MP.MyGraphic.DrawString("Stop: " & CStr(usgbuff(SingSweepOK)) & " MHz  ", mFont, mBrush, 360, 275)
+        MP.MyGraphic.DrawString("Stop: " & CStr(usgbuff(SweepPoint)) & " MHz  ", mFont, mBrush, 360, 275)
         ' Moves the origin to the lower-left corner of the 400 x 240 plot and flips Y so higher
         ' levels draw higher. The mouse handler relies on this 40-pixel left margin.
         MP.MyGraphic.TranslateTransform(40, 270)
@@ -94,10 +94,10 @@ Public Class Usgform
                 y2 = 240 + 30 * (PeakBuff(v + 1) - Reflevel) / Val(ComboBox1.Text)
                 If y2 > 240 Then y2 = 240
                 If y2 < 0 Then y2 = 0
-                ' Point n lands at n * 400 / SingSweepOK pixels: 400 points give 1 px each, 50
+                ' Point n lands at n * 400 / SweepPoint pixels: 400 points give 1 px each, 50
                 ' points give 8 px each.
-                x1 = v * (400 / SingSweepOK)
-                x2 = (v + 1) * (400 / SingSweepOK)
+                x1 = v * (400 / SweepPoint)
+                x2 = (v + 1) * (400 / SweepPoint)
                 MP.MyGraphic.DrawLine(MYpen, x1, y1, x2, y2)
             Next
             y1 = 240 + 30 * (PeakBuff(MarkCount) - Reflevel) / Val(ComboBox1.Text)
@@ -105,7 +105,7 @@ Public Class Usgform
             If y1 < 0 Then y1 = 0
             MYpen.Color = PenColor
             MYpen.DashStyle = Drawing2D.DashStyle.Solid
-            x1 = MarkCount * (400 / SingSweepOK)
+            x1 = MarkCount * (400 / SweepPoint)
             MP.MyGraphic.DrawLine(MYpen, x1 - 3, y1 + 3, x1, y1)
             MP.MyGraphic.DrawLine(MYpen, x1, y1, x1 + 3, y1 + 3)
             ' Flips Y back so the marker label is not mirrored. The label position therefore
@@ -142,7 +142,7 @@ Public Class Usgform
             ReadCount = 0
             readOK = False
             Button2.Enabled = False
-            For n = 0 To SingSweepOK
+            For n = 0 To SweepPoint
 
 
 
@@ -168,7 +168,7 @@ Public Class Usgform
                 ' saved, either raw or normalized.
                 PeakBuff(n) = Val(DBvalue)
                 Actualvalue(n) = Val(DBvalue)
-                If ReadCount < SingSweepOK Then
+                If ReadCount < SweepPoint Then
                     ReadCount = ReadCount + 1
                 End If
             Next
@@ -201,7 +201,7 @@ ShowWave:
             ReadCount = 0
             readOK = False
             Button2.Enabled = False
-            For n = 0 To SingSweepOK
+            For n = 0 To SweepPoint
 
 
                 If StopRead = True Then GoTo ShowWave
@@ -220,7 +220,7 @@ ShowWave:
                 ' reads exactly the target. Example: target -10 and raw -23.5 give an offset of
                 ' 13.5, and a later raw -25 shows as -11.5 dB.
                 PeakBuff(n) = Val(DBvalue) + NormalBuff(n)
-                If ReadCount < SingSweepOK Then
+                If ReadCount < SweepPoint Then
                     ReadCount = ReadCount + 1
                 End If
             Next
@@ -305,13 +305,13 @@ ShowWave:
 
     End Sub
 
-    Private Sub NumericUpDown1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles USGFreqNum.ValueChanged
+    Private Sub USGPowerNum_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles USGPowerNum.ValueChanged
         If ShowOK = False Then Exit Sub
         Try
             If SendOK Then
                 ' The control ranges from -30 to 0 dBm, and the attenuator receives the positive
                 ' magnitude, so -12 is sent as 12.
-                USG.SendCMD(ADF4351.ADF4351_DSA(USGFreqNum.Value * -1))
+                USG.SendCMD(ADF4351.ADF4351_DSA(USGPowerNum.Value * -1))
             End If
         Catch ex As Exception
             MsgBox("Connected Error!")
@@ -339,9 +339,9 @@ ShowWave:
         StopRead = False
         Spanze = True
         readOK = False
-        ' SingSweepOK freezes this sweep's point count for drawing, marker and normalization.
+        ' SweepPoint freezes this sweep's point count for drawing, marker and normalization.
         ' ComboBox2 only changes WavePoint, which takes effect on the next sweep.
-        SingSweepOK = WavePoint
+        SweepPoint = WavePoint
         NumericUpDown2.Enabled = True
 
 
@@ -402,7 +402,7 @@ ShowWave:
         Button5.Enabled = False
         StopRead = False
         Spanze = True
-        SingSweepOK = WavePoint
+        SweepPoint = WavePoint
         Timer1.Enabled = True
         Timer1.Interval = 1000
         Timer1.Start()
@@ -583,14 +583,14 @@ ShowWave:
 
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim w As Integer
-        For w = 0 To SingSweepOK
+        For w = 0 To SweepPoint
             ' Offsets are stored per point index, so they only hold for the same point count.
             ' ComboBox2 disables normalization when the count changes.
             NormalBuff(w) = NumericUpDown1.Value - Actualvalue(w)
         Next
         If onRB.Checked = True Then
             NorDB = " dB"
-            For w = 0 To SingSweepOK
+            For w = 0 To SweepPoint
                 PeakBuff(w) = Actualvalue(w) + NormalBuff(w)
             Next
             DrawRect(PictureBox1.CreateGraphics)
@@ -608,7 +608,7 @@ ShowWave:
         If NumericUpDown2.Value > stopNum.Value Then NumericUpDown2.Value = stopNum.Value
         ' Maps the marker frequency to the point at or below it. With start 100, stop 500, mark
         ' 300 and 400 points, the index is 200.
-        If stopNum.Value > startNum.Value Then MarkCount = Fix((NumericUpDown2.Value - startNum.Value) / (stopNum.Value - startNum.Value) * SingSweepOK) Else MarkCount = 0
+        If stopNum.Value > startNum.Value Then MarkCount = Fix((NumericUpDown2.Value - startNum.Value) / (stopNum.Value - startNum.Value) * SweepPoint) Else MarkCount = 0
         DrawRect(PictureBox1.CreateGraphics)
     End Sub
 
@@ -629,15 +629,15 @@ ShowWave:
         Location = e.X
         ' Removes the 40-pixel left margin and scales the 400-pixel width to a point index,
         ' clamped to the sweep. With 400 points, x = 240 gives index 200.
-        MarkCount = Fix(((Location - 40) / 400) * SingSweepOK)
+        MarkCount = Fix(((Location - 40) / 400) * SweepPoint)
         If MarkCount < 0 Then MarkCount = 0
-        If MarkCount > SingSweepOK Then MarkCount = SingSweepOK
+        If MarkCount > SweepPoint Then MarkCount = SweepPoint
         DrawRect(PictureBox1.CreateGraphics)
     End Sub
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         ' A point count different from the last sweep's disables normalization until the next
         ' sweep. Returning to the same count re-enables Normalize only if that sweep completed.
-        If SingSweepOK <> Val(ComboBox2.Text) Then
+        If SweepPoint <> Val(ComboBox2.Text) Then
             If Button2.Enabled = True Then
 
                 offRB.Enabled = False
@@ -670,10 +670,10 @@ ShowWave:
 
                 Dirpath = My.Computer.FileSystem.GetParentPath(SaveDialog.FileName)
                 writer = New System.IO.StreamWriter(SaveDialog.FileName, False)
-                For I = 0 To SingSweepOK
+                For I = 0 To SweepPoint
                     ' Frequency is written in Hz. The level comes from PeakBuff, so normalized
                     ' values are saved when normalization is on. The row count is the last
-                    ' sweep's SingSweepOK + 1.
+                    ' sweep's SweepPoint + 1.
                     writer.WriteLine(usgbuff(I) * 1000000 & "," & PeakBuff(I))
                 Next
                 writer.Close() '關閉
