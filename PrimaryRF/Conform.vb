@@ -20,7 +20,7 @@ Public Class Conform
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         RF.PortName = ComboBox1.Text
         ' On failure the dialog stays open so another port can be tried.
-        If RF.connect Then
+        If RF.Connect Then
             GRFCOM = RF.PortName
             MDIform.GRFConnectOK()
             Me.Close()

@@ -20,7 +20,7 @@ Public Class GSPConform
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         GSP.PortName = ComboBox1.Text
         ' On failure the dialog stays open so another port can be tried.
-        If GSP.connect Then
+        If GSP.Connect Then
             MDIform.GSPConnectOK()
             Me.Close()
         Else

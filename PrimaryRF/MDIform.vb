@@ -196,8 +196,8 @@ Public Class MDIform
         ' IDName is set by the connect actions, so an empty value means no connect was tried and
         ' nothing is closed.
         If IDName <> "" Then
-            RF.disconnect()
-            GSP.disconnect()
+            RF.Disconnect()
+            GSP.Disconnect()
         End If
         For Each ChildForm As Form In Me.MdiChildren
             ChildForm.Close()
@@ -208,7 +208,7 @@ Public Class MDIform
         IDName = "GRF"
         GRFisOK = False
         ' RF is closed first so the search starts from a closed port.
-        RF.disconnect()
+        RF.Disconnect()
         ToolStripStatusLabel1.ForeColor = Color.Yellow
         ToolStripStatusLabel1.Text = "It's Loading ......"
 
@@ -271,19 +271,19 @@ Public Class MDIform
         For Each portname In myArray
             If Md = "GSP" Then
                 GSP.PortName = portname
-                If GSP.connect Then
+                If GSP.Connect Then
                     COMPortName = portname
                     Return True
                 End If
             ElseIf Md = "USG" Then
                 RF.PortName = portname
-                If RF.connect Then
+                If RF.Connect Then
                     COMPortName = portname
                     Return True
                 End If
             Else
                 RF.PortName = portname
-                If RF.connect Then
+                If RF.Connect Then
                     COMPortName = portname
                     Return True
                 End If
@@ -332,7 +332,7 @@ Public Class MDIform
             SendCenter()
         Else
             GSP.PortName = GSPCOM
-            If GSP.connect Then
+            If GSP.Connect Then
                 GSPisOK = True
                 SendCenter()
             Else
@@ -348,7 +348,7 @@ Public Class MDIform
             SendStart()
         Else
             GSP.PortName = GSPCOM
-            If GSP.connect Then
+            If GSP.Connect Then
                 GSPisOK = True
                 SendStart()
             Else
@@ -364,7 +364,7 @@ Public Class MDIform
             SendStop()
         Else
             GSP.PortName = GSPCOM
-            If GSP.connect Then
+            If GSP.Connect Then
                 GSPisOK = True
                 SendStop()
             Else
@@ -380,7 +380,7 @@ Public Class MDIform
             SendSpan()
         Else
             GSP.PortName = GSPCOM
-            If GSP.connect Then
+            If GSP.Connect Then
                 GSPisOK = True
                 SendSpan()
             Else
@@ -396,7 +396,7 @@ Public Class MDIform
             SendRef()
         Else
             GSP.PortName = GSPCOM
-            If GSP.connect Then
+            If GSP.Connect Then
                 GSPisOK = True
                 SendRef()
             Else
@@ -413,7 +413,7 @@ Public Class MDIform
             SendDbm()
         Else
             GSP.PortName = GSPCOM
-            If GSP.connect Then
+            If GSP.Connect Then
                 GSPisOK = True
                 SendDbm()
             Else
@@ -434,7 +434,7 @@ Public Class MDIform
             SendScale()
         Else
             GSP.PortName = GSPCOM
-            If GSP.connect Then
+            If GSP.Connect Then
                 GSPisOK = True
                 SendScale()
             Else
@@ -487,7 +487,7 @@ Public Class MDIform
             If AutoConnect("USG") = True Then
                 USGCOM = COMPortName
                 TitleName = IDName
-                USG.disconnect()
+                USG.Disconnect()
             Else
                 ToolStripStatusLabel1.Text = "Connected Error!"
             End If
@@ -534,7 +534,7 @@ Public Class MDIform
                     SendBwMode()
                 Else
                     GSP.PortName = GSPCOM
-                    If GSP.connect Then
+                    If GSP.Connect Then
                         GSPisOK = True
                         SendBwMode()
                     Else
@@ -557,7 +557,7 @@ Public Class MDIform
             SendBw()
         Else
             GSP.PortName = GSPCOM
-            If GSP.connect Then
+            If GSP.Connect Then
                 GSPisOK = True
                 SendBw()
             Else
@@ -575,7 +575,7 @@ Public Class MDIform
             RF.SendCMD("AF:" & CStr(Convert.ToDouble(afNum.Value) * 1000000))
         Else
             RF.PortName = GRFCOM
-            If RF.connect Then
+            If RF.Connect Then
                 GRFisOK = True
                 RF.SendCMD("AF:" & CStr(Convert.ToDouble(afNum.Value) * 1000000))
             Else
@@ -597,7 +597,7 @@ Public Class MDIform
             RF.SendCMD("Wave:" & CStr(GrfWaveformCB.SelectedIndex))
         Else
             RF.PortName = GRFCOM
-            If RF.connect Then
+            If RF.Connect Then
                 GRFisOK = True
                 RF.SendCMD("Wave:" & CStr(GrfWaveformCB.SelectedIndex))
             Else
@@ -613,7 +613,7 @@ Public Class MDIform
             RF.SendCMD("rF:" & CStr(rfNum.Value))
         Else
             RF.PortName = GRFCOM
-            If RF.connect Then
+            If RF.Connect Then
                 GRFisOK = True
                 RF.SendCMD("rF:" & CStr(rfNum.Value))
             Else
@@ -634,7 +634,7 @@ Public Class MDIform
 
         Else
             RF.PortName = GRFCOM
-            If RF.connect Then
+            If RF.Connect Then
                 GRFisOK = True
                 If tp1CheckBox.Checked = True Then
                     RF.SendCMD("B1:0")
@@ -659,7 +659,7 @@ Public Class MDIform
 
         Else
             RF.PortName = GRFCOM
-            If RF.connect Then
+            If RF.Connect Then
                 GRFisOK = True
                 If tp2CheckBox.Checked = True Then
                     RF.SendCMD("B2:0")
@@ -684,7 +684,7 @@ Public Class MDIform
 
         Else
             RF.PortName = GRFCOM
-            If RF.connect Then
+            If RF.Connect Then
                 GRFisOK = True
                 If tp3CheckBox.Checked = True Then
                     RF.SendCMD("B3:0")
@@ -708,7 +708,7 @@ Public Class MDIform
             End If
         Else
             RF.PortName = GRFCOM
-            If RF.connect Then
+            If RF.Connect Then
                 GRFisOK = True
                 If tp4CheckBox.Checked = True Then
                     RF.SendCMD("B4:0")
@@ -733,7 +733,7 @@ Public Class MDIform
 
         Else
             RF.PortName = GRFCOM
-            If RF.connect Then
+            If RF.Connect Then
                 GRFisOK = True
                 If tp5CheckBox.Checked = True Then
                     RF.SendCMD("B5:0")
@@ -748,8 +748,8 @@ Public Class MDIform
     End Sub
 
     Private Sub DisconnectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisconnectToolStripMenuItem.Click
-        RF.disconnect()
-        GSP.disconnect()
+        RF.Disconnect()
+        GSP.Disconnect()
     End Sub
 
     Private Sub GroupBox6_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox6.Enter
@@ -769,7 +769,7 @@ Public Class MDIform
                 GroupBox4.Visible = False
                 GSP730ToolStripMenuItem.Enabled = False
                 GSPisOK = False
-                GSP.disconnect()
+                GSP.Disconnect()
                 MsgBox("Connected Error!")
 
             End If
@@ -779,7 +779,7 @@ Public Class MDIform
                 GroupBox3.Visible = False
                 GRF1300ToolStripMenuItem.Enabled = False
                 GRFisOK = False
-                RF.disconnect()
+                RF.Disconnect()
                 MsgBox("Connected Error!")
 
             End If
@@ -815,7 +815,7 @@ Public Class MDIform
         ' handler.
         GRFisOK = False
         GRF1300ToolStripMenuItem.Enabled = False
-        RF.disconnect()
+        RF.Disconnect()
     End Sub
 
     Private Sub GSP730ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GSP730ToolStripMenuItem.Click
@@ -824,6 +824,6 @@ Public Class MDIform
         ' handler.
         GSPisOK = False
         GSP730ToolStripMenuItem.Enabled = False
-        GSP.disconnect()
+        GSP.Disconnect()
     End Sub
 End Class

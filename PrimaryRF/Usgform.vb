@@ -127,18 +127,18 @@ Public Class Usgform
 
         Try
             GSP.SendCMD("meas:span 100 mhz")
-            GSP.delay(1000)
+            GSP.Delay(1000)
             ' The analyzer is always centered 45 MHz above the generator frequency, and both sweep
             ' routines use the same offset.
             GSP.SendCMD("meas:freq:cen " & CStr(c(0) + 45) & " mhz")
-            GSP.delay(1000)
-            GSP.delay(1000)
+            GSP.Delay(1000)
+            GSP.Delay(1000)
             ' R4, R1 and R0 are sent in this order for every frequency change, with R0 last, in
             ' both sweep routines.
             USG.SendCMD(ADF4351.ADF4351_R4(c(0)))
             USG.SendCMD(ADF4351.ADF4351_R1(c(0)))
             USG.SendCMD(ADF4351.ADF4351_R0(c(0)))
-            GSP.delay(1000)
+            GSP.Delay(1000)
             ReadCount = 0
             readOK = False
             Button2.Enabled = False
@@ -161,7 +161,7 @@ Public Class Usgform
                 GSP.Delay(300)
                 GSP.SendCMD("meas:mark:topeak 1")
 
-                GSP.delay(100)
+                GSP.Delay(100)
 
                 GSP.SendQuery("meas:mark:norm:level 1?", DBvalue)
                 ' Actualvalue always keeps the raw reading, while PeakBuff holds what is shown and
@@ -190,12 +190,12 @@ ShowWave:
 
         Try
             GSP.SendCMD("meas:span 100 mhz")
-            GSP.delay(1000)
+            GSP.Delay(1000)
             USG.SendCMD(ADF4351.ADF4351_R4(c(0)))
             USG.SendCMD(ADF4351.ADF4351_R1(c(0)))
             USG.SendCMD(ADF4351.ADF4351_R0(c(0)))
             GSP.SendCMD("meas:freq:cen " & CStr(c(0) + 45) & " mhz")
-            GSP.delay(1000)
+            GSP.Delay(1000)
 
 
             ReadCount = 0
@@ -240,7 +240,7 @@ ShowWave:
         ' Re-enables the menu entry for this form, releases the USG port and restarts the parent
         ' form's timer.
         MDIform.USGAsTGForGSP730ToolStripMenuItem.Enabled = True
-        USG.disconnect
+        USG.Disconnect()
         MDIform.Timer2.Enabled = True
     End Sub
 
@@ -262,9 +262,9 @@ ShowWave:
         ComboBox2.SelectedIndex = 0
         ShowOK = True
 
-        GSP.disconnect
-        GSP.portname = GSPCOM
-        GSP.opencom
+        GSP.Disconnect()
+        GSP.PortName = GSPCOM
+        GSP.OpenCOM()
 
 
         '-----------read Ref Level-----------
@@ -289,8 +289,8 @@ ShowWave:
         ' Analyzer scale 1 to 4 selects list item 10, 5, 2 or 1.
         ComboBox1.SelectedIndex = Val(GSPPara.ScaleStr) - 1
 
-        USG.portname = USGCOM
-        USG.connect
+        USG.PortName = USGCOM
+        USG.Connect()
         Button5.Enabled = False
         offRB.Enabled = False
         onRB.Enabled = False
