@@ -19,7 +19,6 @@ Public Class GGTLib
     End Function
     Public Function ADF4351_R4(ByVal currentfreq As Double) As String
         'R4 is to setup output {POWER, RF enable; feedback to VCO; DvidedOut; BandSel} and clock divider Mode
-        Dim x As Integer = 0
         Dim tmpR4, lowbyte, highbyte, tmpdiv As String
         lowbyte = "00000000"
         tmpdiv = "10000001"
@@ -96,11 +95,9 @@ Public Class GGTLib
     End Function
     Public Function ADF4351_R0(ByVal currentfreq As Double) As String
         'R0 is to set frequence
-        Dim lowbyte, highbyte, reg13_6, reg11_0, tmpreg As String
-        Dim BandDivider, Channel_Spacing, int_value, frac_value, fracF_value, frac_value_12bin As Integer
-        Dim MSBF, Reg_Prescaler, Reg_Intg, Reg_FracF As Integer
+        Dim highbyte, reg13_6, reg11_0, tmpreg As String
+        Dim BandDivider, Channel_Spacing, int_value, fracF_value As Integer
         Dim Freq_Band, Resolution As Integer
-        Dim tmpreg_digit, tmp_frac_value_12bin, count, count1, tmpint_to_8bin As String
         highbyte = "00000000"
         reg13_6 = "0"
         reg11_0 = ""
@@ -157,23 +154,19 @@ Public Class GGTLib
         ' Set Prescaler to reg_INT, reg_FRAC(set MOD module to 12  following dessign of ADF4351 USBGGT Code) 
         '   INT = Frf \ FPFD
         '   FRAC = ((Frf Mod FPFD)/FPFD) * MOD
-        Dim n As Integer = 0
-        Dim m As Integer = 0
         Dim tmpbin As String = ""
         Dim i As Integer = 0
-        n = int_value
-        tmpbin = Convert.ToString(n, 2) 'end of operater is 2 => convert decimal to binary
+        tmpbin = Convert.ToString(int_value, 2) 'end of operater is 2 => convert decimal to binary
         ' INT lies between 88 and 176, so its binary form has 7 or 8 digits. Both branches place
         ' it in 9 bits, ending at the first bit of tmpreg.
         If tmpbin.Length = 7 Then
-            reg13_6 = "00" + Mid(tmpbin, 1, 6).ToString
-            tmpreg = Mid(tmpbin, 7, 1).ToString
+            reg13_6 = "00" + Mid(tmpbin, 1, 6)
+            tmpreg = Mid(tmpbin, 7, 1)
         Else
-            reg13_6 = "0" + Mid(tmpbin, 1, 7).ToString
-            tmpreg = Mid(tmpbin, 8, 1).ToString
+            reg13_6 = "0" + Mid(tmpbin, 1, 7)
+            tmpreg = Mid(tmpbin, 8, 1)
         End If
-        n = fracF_value
-        tmpbin = Convert.ToString(n, 2)
+        tmpbin = Convert.ToString(fracF_value, 2)
         If (tmpbin.Length <> 12) Then
             i = 12 - tmpbin.Length
             For j As Integer = i To 1 Step -1
@@ -181,8 +174,8 @@ Public Class GGTLib
             Next
         End If
         ' Word layout is 8 bits highbyte, 9 bits INT, 12 bits FRAC, then three zero bits for R0.
-        tmpreg = tmpreg + Mid(tmpbin, 1, 7).ToString
-        reg11_0 = Mid(tmpbin, 8, 5).ToString
+        tmpreg = tmpreg + Mid(tmpbin, 1, 7)
+        reg11_0 = Mid(tmpbin, 8, 5)
         reg11_0 = reg11_0 + "000"
         Return ("8" + highbyte + reg13_6 + tmpreg + reg11_0 + Chr(13))
     End Function
@@ -215,8 +208,7 @@ Public Class GGTLib
         Return ("4" + DSA_val + Chr(13))
     End Function
     Public Function ADF4351_USG() As String
-        Dim resp As String = "5PELNETRA" & Chr(13)
-        Return resp
+        Return "5PELNETRA" & Chr(13)
     End Function
 #End Region
 End Class ' end of Class Definition

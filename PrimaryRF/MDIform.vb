@@ -30,7 +30,6 @@ Public Class MDIform
     End Function
     Private PerformFreq As Long
     Public Sub ReadBaseBand()
-        Dim Wave As String
         IsSend = False
         RF.SendQuery("AF?", GRFPara.AFStr)
         ' The reply is in Hz and the control shows MHz, so "1500000" shows as 1.5. The control
@@ -110,7 +109,6 @@ Public Class MDIform
         IsSend = True
     End Sub
     Public Sub ReadAmpl()
-        Dim i As Integer
         IsSend = False
         GSP.SendQuery("meas:refl?", GSPPara.ReflStr)
         refNum.Value = Val(GSPPara.ReflStr)
@@ -293,7 +291,6 @@ Public Class MDIform
         Return False
     End Function
     Public Sub ReadGRF()
-        Dim md As String = ""
 
     End Sub
 
@@ -787,7 +784,6 @@ Public Class MDIform
         Timer2.Enabled = True
     End Sub
     Public Sub delay(ByVal Delay_mS As Integer)
-        Dim PerformCtr As Long
         Dim PerformStart As Long
         Dim end_time As Long
         Dim Elapsed As Long

@@ -42,10 +42,6 @@ Public Class RFCOM
     ''' the query, such as a read timeout after 3000 ms, gives False.
     ''' </summary>
     Public Function Connect() As Boolean
-        Dim strSearch As String = ""
-        Dim strResult As String = ""
-        Dim FunStatus As Integer = 0
-        Dim BolConnectFlag As Boolean = False
         Dim IDResponse As String = ""
         Try
             Try
@@ -102,9 +98,6 @@ Public Class RFCOM
     ''' open, it returns True without the check.
     ''' </summary>
     Public Function OpenCOM() As Boolean
-        Dim strResult As String = ""
-        Dim strSearch As String = ""
-        Dim FunStatus As Integer = 0
         Try
             With SerialPort1
                 .PortName = strPortName
@@ -152,15 +145,11 @@ Public Class RFCOM
     ''' can run during the wait. Resolution is about 10 ms or coarser.
     ''' </summary>
     Public Sub Delay(ByVal Delay_mS As Long)
-        Dim PerFreq As Long
-
         Dim CurL As Long
 
         Dim begL As Long
 
         Dim Duration As Long
-
-        Dim toNow As Long
 
         Try
 
@@ -224,7 +213,6 @@ Public Class RFCOM
     ''' Does not wait. Returns False at once when no byte is buffered.
     ''' </summary>
     Public Function ReadByBytes(ByRef InByte As Byte) As Boolean
-        Dim i As Integer 'count
         Try
             SerialPort1.Open()
             If SerialPort1.BytesToRead > 0 Then
@@ -280,16 +268,13 @@ Public Class RFCOM
                 As Boolean
 
         Dim byters(50) As Byte
-        Dim rc As Integer, cnt As Integer
-
-        Dim FunStatus As Boolean = False
+        Dim rc As Integer
 
         Dim Outstring As String
 
         Dim BolRes As Boolean = False
 
         Outstring = ""
-        cnt = 0
 
 
         Application.DoEvents()
@@ -347,15 +332,11 @@ Public Class RFCOM
                                 Optional ByVal TimeOut_S As Integer = 1) _
                                 As Boolean
 
-        Dim rc As Integer, cnt As Integer
+        Dim rc As Integer
 
         Dim BolRes As Boolean = False
 
         Dim Outstring As String = ""
-
-        Dim FunStatus As Boolean = False
-
-        cnt = 0
 
         rc = 0
         Try
@@ -413,7 +394,7 @@ Public Class RFCOM
             stCMD = "*IDN?"
         End If
 
-        Dim bolRes As Boolean = SendQuery(stCMD, stResponse)
+        SendQuery(stCMD, stResponse)
 
         Return stResponse
     End Function

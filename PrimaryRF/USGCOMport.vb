@@ -62,12 +62,7 @@ Public Class USGCOMport
     '
     Public Function Connect() As Boolean
         Dim bnReturn As Boolean
-        Dim intTimeout As Integer
-        Dim strErrMessage As String = ""
-        Dim strErrMsg As String = ""
-        intTimeout = 0
         Dim bSucceed As Boolean = False
-        Dim strtrigger As String = ""
 
         Do
             bSucceed = False
@@ -178,12 +173,8 @@ Public Class USGCOMport
 
     End Function
     Public Function SendQuery(ByVal Command As String, ByRef inString As String, Optional ByVal Buffcount As Long = 1024, Optional ByVal EOFChar As Char = ControlChars.Cr, Optional ByVal TimeOut_S As Integer = 1) As Boolean
-        Dim count As Integer
-        Dim readlength As Boolean = False
         Dim instr As String
-        Dim timeout As Boolean = False
         instr = ""
-        count = 0
         SendQuery = False
         Try
             SerialPort1.Open()
@@ -213,16 +204,13 @@ Public Class USGCOMport
     Public Function GetIDN() As String
         GetIDN = ""
         Dim ReturnString As String = ""
-        Dim TempString As String = ""
         ' Connect must have run first.
         If bnisOpen = False Then
             Throw New Exception("Serialport Closed")
         Else
-            TempString = Module1.USGName
-
             ' An empty or failed reply yields an empty string. Exceptions from SendQuery propagate
             ' to the caller.
-            Dim bnReturn As Boolean = SendQuery(TempString, ReturnString)
+            SendQuery(Module1.USGName, ReturnString)
             GetIDN = ReturnString
         End If
     End Function

@@ -47,7 +47,7 @@ Public Class Usgform
     End Sub
 
     Public Sub DrawRect(ByVal Pic As Graphics)
-        Dim V, h, x1, x2 As Integer
+        Dim v, h, x1, x2 As Integer
         Dim y1, y2 As Single
 
         ' A new bitmap is built on every call and kept in MP, so MP always holds the most recent
@@ -245,14 +245,12 @@ ShowWave:
     End Sub
 
     Private Sub Usgform_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim LabelText As String
         Me.Owner = MDIform
         Text = "USG(" & TitleName & ") as TG for GSP-730"
 
         ' SendOK stays False while controls are filled from the analyzer's replies, so their
         ' ValueChanged handlers do not send the same values back.
         SendOK = False
-        LabelText = Mid(TitleName, 10, 4)
 
         DWidth = PictureBox1.Width
         DHeight = PictureBox1.Height
@@ -549,7 +547,7 @@ ShowWave:
         DstRectangle = New Rectangle(0, 0, CType(newWidth, Integer), CType(newHeight, Integer))
         Pictemp.Image = MP.Mybmp
         g = e.Graphics
-        g.DrawImage(CType(Pictemp.Image, Image), DstRectangle, 0, 0, curWidth, curHeight, System.Drawing.GraphicsUnit.Pixel)
+        g.DrawImage(Pictemp.Image, DstRectangle, 0, 0, curWidth, curHeight, System.Drawing.GraphicsUnit.Pixel)
 
     End Sub
 
@@ -625,11 +623,9 @@ ShowWave:
     End Sub
 
     Private Sub PictureBox1_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseUp
-        Dim Location As Double
-        Location = e.X
         ' Removes the 40-pixel left margin and scales the 400-pixel width to a point index,
         ' clamped to the sweep. With 400 points, x = 240 gives index 200.
-        MarkCount = Fix(((Location - 40) / 400) * SweepPoint)
+        MarkCount = Fix(((e.X - 40) / 400) * SweepPoint)
         If MarkCount < 0 Then MarkCount = 0
         If MarkCount > SweepPoint Then MarkCount = SweepPoint
         DrawRect(PictureBox1.CreateGraphics)
@@ -658,7 +654,6 @@ ShowWave:
 
     Private Sub SaveToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripButton.Click
         Dim SaveDialog As New SaveFileDialog
-        Dim Dirpath As String
         Dim writer As StreamWriter
         Dim I As Integer
         Try
@@ -668,7 +663,6 @@ ShowWave:
             SaveDialog.RestoreDirectory = False
             If SaveDialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
 
-                Dirpath = My.Computer.FileSystem.GetParentPath(SaveDialog.FileName)
                 writer = New System.IO.StreamWriter(SaveDialog.FileName, False)
                 For I = 0 To SweepPoint
                     ' Frequency is written in Hz. The level comes from PeakBuff, so normalized
