@@ -76,7 +76,6 @@ Public Class Usgform
         For v = 0 To 400 Step 40
             MP.MyGraphic.DrawLine(MYpen, v, 0, v, 240)
         Next
-        mBrush = New SolidBrush(PenColor)
         For h = 0 To 240 Step 30
             MP.MyGraphic.DrawLine(MYpen, 0, h, 400, h)
         Next
